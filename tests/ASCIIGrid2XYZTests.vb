@@ -16,8 +16,10 @@ Public Class ASCIIGrid2XYZTests
         Directory.Delete(folder, True)
     End Sub
 
+    Private Const GoodHeader As String = "ncols 3|nrows 2|xllcorner 100|yllcorner 200|cellsize 10|NODATA_value -9999"
+
     ' Two rows of three cells, the top row first; one nodata cell.
-    Private Function Grid(Optional header As String = "ncols 3|nrows 2|xllcorner 100|yllcorner 200|cellsize 10|NODATA_value -9999") As String
+    Private Function Grid(Optional header As String = GoodHeader) As String
         Dim name = Path.Combine(folder, "grid.asc")
         File.WriteAllText(name, header.Replace("|", vbLf) & vbLf & "1.5 2 -9999" & vbLf & "4 5.25 6" & vbLf)
         Return name
@@ -46,7 +48,7 @@ Public Class ASCIIGrid2XYZTests
     <InlineData("nodata_value", "tab", vbTab)>
     Sub ConvertsToXyzWithTheChosenDelimiter(keyword As String, box As String, delimiter As String)
         Dim output = Path.Combine(folder, "out.xyz")
-        Dim grid = Me.Grid("ncols 3|nrows 2|xllcorner 100|yllcorner 200|cellsize 10|" & keyword & " -9999")
+        Dim grid = Me.Grid(GoodHeader.Replace("NODATA_value", keyword))
         Assert.Equal(1, ClickThrough(main, "Start_1", {grid, output}, box))
         Dim expected = {"105 215 1.5", "115 215 2", "105 205 4", "115 205 5.25", "125 205 6"}
         Assert.Equal(expected.Select(Function(l) l.Replace(" ", delimiter)), File.ReadAllLines(output))

@@ -20,14 +20,14 @@ Module Dialogs
                     ticks(dialog) = If(ticks.ContainsKey(dialog), ticks(dialog), 0) + 1
                     If ticks(dialog) = 50 Then dialog.Close()
                     If ticks(dialog) > 1 Then Continue For
-                    Dim buttons = dialog.Controls.OfType(Of Button)()
+                    Dim accept = dialog.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Open" OrElse b.Text = "Save")
                     If dialog.Name = "Form2" Then
                         CType(dialog.Controls(delimiter), CheckBox).Checked = True
                         CType(dialog.Controls("OK"), Button).PerformClick()
-                    ElseIf buttons.Any(Function(b) b.Text = "Open" OrElse b.Text = "Save") Then
+                    ElseIf accept IsNot Nothing Then
                         dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = names(nextName)
                         nextName += 1
-                        buttons.First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                        accept.PerformClick()
                     Else
                         messages += 1
                         dialog.Close()
