@@ -7,6 +7,9 @@ Public Class ASCIIGrid2XYZ
         ' The loops call Application.DoEvents, so the form stays disabled to stop a second click
         ' from starting another conversion while one is running.
         Me.Enabled = False 'Disable the Form
+        ' A read or write error, such as a grid body with fewer values than the header declares,
+        ' goes to CloseFiles, which reports it, closes the files and enables the form again.
+        On Error GoTo CloseFiles
         Dim x0, x1, x2, cellsize, xy As Double 'x0 is the xllcorner, xy is the yllcorner
         Dim i, k, nrows, ncols As Integer
         Dim delimiter, tosavex, tosavey, tosavez As String
@@ -75,11 +78,6 @@ Public Class ASCIIGrid2XYZ
                                                 nodata = Val(Mid(outdata, 13, Len(outdata) - 12))
 
                                                 'End of the header, now read and import the data
-                                                'First open the file for writing
-                                                out_file_number = FreeFile()
-                                                ' Output mode replaces any existing file with this
-                                                ' name.
-                                                FileOpen(out_file_number, sname, OpenMode.Output, OpenAccess.Write, OpenShare.LockWrite)
                                                 'Setting parameters for the progress bar
                                                 ProgressBar1.Minimum = 0
                                                 ' Maximum equals nrows, so setting Value to the row
@@ -90,17 +88,22 @@ Public Class ASCIIGrid2XYZ
                                                 'options for the delimiter between x y and z. Using a sub
                                                 ' to define the variable delimiter)
                                                 result = Form2Display.ShowDialog
-                                                ' If the dialog is not closed with OK, delimiter
-                                                ' stays Nothing and the three values are joined with
-                                                ' nothing between them. If more than one option is
-                                                ' checked, the last test that matches wins.
+                                                ' If the dialog is not closed with OK, nothing is
+                                                ' converted and no file is written. If more than one
+                                                ' option is checked, the last test that matches wins.
                                                 If result = DialogResult.OK Then
                                                     If Form2Display.comma.Checked Then delimiter = ","
                                                     If Form2Display.semicolon.Checked Then delimiter = ";"
                                                     If Form2Display.tab.Checked Then delimiter = vbTab
                                                     If Form2Display.space.Checked Then delimiter = " "
                                                 End If
-                                                Form2.Dispose()
+                                                Form2Display.Dispose()
+                                                If result <> DialogResult.OK Then GoTo CloseFiles
+                                                'First open the file for writing
+                                                out_file_number = FreeFile()
+                                                ' Output mode replaces any existing file with this
+                                                ' name.
+                                                FileOpen(out_file_number, sname, OpenMode.Output, OpenAccess.Write, OpenShare.LockWrite)
 
                                                 'Code to read the body of the ASCII grid file (as a loop)
                                                 For i = 1 To nrows
@@ -180,8 +183,11 @@ Public Class ASCIIGrid2XYZ
                 End If
             End If
         End If
-        ' Reached after success, cancel and every header error, so the form is enabled again on
-        ' all of these paths.
+        ' Reached after success, cancel, every header error and every read or write error, so the
+        ' files are closed and the form is enabled again on all of these paths.
+CloseFiles:
+        If Err.Number <> 0 Then MsgBox(Err.Description & " File not converted")
+        FileClose()
         Me.Enabled = True
     End Sub
 
@@ -195,6 +201,8 @@ Public Class ASCIIGrid2XYZ
         'while the .hdr contains the geographical information
 
         Me.Enabled = False 'Disable the Form
+        ' Read and write errors go to CloseFiles, as in Start_1_Click.
+        On Error GoTo CloseFiles
         ' x1 and y1 hold the lower-left corner, not a cell centre.
         Dim x1, y1, cellsize As Double
         Dim ncols, nrows As Integer
@@ -322,6 +330,7 @@ Public Class ASCIIGrid2XYZ
                                                 PrintLine(bil_file_number, "NCOLS          " & ncols)
                                                 PrintLine(bil_file_number, "NBANDS         1")
                                                 PrintLine(bil_file_number, "NBITS          32")
+                                                PrintLine(bil_file_number, "PIXELTYPE      FLOAT")
                                                 ' One band of 4-byte values makes each row ncols * 4
                                                 ' bytes long, so 100 columns give 400. With a single
                                                 ' band, the band row and total row sizes are equal.
@@ -380,8 +389,11 @@ Public Class ASCIIGrid2XYZ
                 End If
             End If
         End If
-        ' Reached after success, cancel and every header error, so the form is enabled again on
-        ' all of these paths.
+        ' Reached after success, cancel, every header error and every read or write error, so the
+        ' files are closed and the form is enabled again on all of these paths.
+CloseFiles:
+        If Err.Number <> 0 Then MsgBox(Err.Description & " File not converted")
+        FileClose()
         Me.Enabled = True
     End Sub
 

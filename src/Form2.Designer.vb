@@ -32,6 +32,7 @@ Partial Class Form2
         'comma
         '
         Me.comma.AutoSize = True
+        Me.comma.Checked = True
         Me.comma.Location = New System.Drawing.Point(12, 12)
         Me.comma.Name = "comma"
         Me.comma.TabIndex = 0

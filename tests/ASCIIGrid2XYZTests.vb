@@ -43,8 +43,9 @@ Public Class ASCIIGrid2XYZTests
         Assert.True(program.Join(20000))
     End Sub
 
+    ' The first case ticks no box and clicks OK: comma is ticked at first.
     <Theory>
-    <InlineData("NODATA_value", "comma", ",")>
+    <InlineData("NODATA_value", "", ",")>
     <InlineData("nodata_value", "tab", vbTab)>
     Sub ConvertsToXyzWithTheChosenDelimiter(keyword As String, box As String, delimiter As String)
         Dim output = Path.Combine(folder, "out.xyz")
@@ -62,8 +63,8 @@ Public Class ASCIIGrid2XYZTests
         Dim bytes = File.ReadAllBytes(output)
         Assert.Equal({1.5F, 2.0F, -9999.0F, 4.0F, 5.25F, 6.0F}, Enumerable.Range(0, bytes.Length \ 4).Select(Function(i) BitConverter.ToSingle(bytes, i * 4)))
         Assert.Equal({"BYTEORDER      I", "LAYOUT         BIL", "NROWS          2", "NCOLS          3",
-                      "NBANDS         1", "NBITS          32", "BANDROWBYTES   12", "TOTALROWBYTES  12",
-                      "BANDGAPBYTES   0", "NODATA         -9999", "ULXMAP          105", "ULYMAP          215",
+                      "NBANDS         1", "NBITS          32", "PIXELTYPE      FLOAT", "BANDROWBYTES   12",
+                      "TOTALROWBYTES  12", "BANDGAPBYTES   0", "NODATA         -9999", "ULXMAP          105", "ULYMAP          215",
                       "XDIM            10", "YDIM            10"}, File.ReadAllLines(Path.Combine(folder, "out.hdr")))
     End Sub
 
@@ -73,12 +74,24 @@ Public Class ASCIIGrid2XYZTests
         Assert.Equal({"grid.asc", "out.bil", "out.hdr"}, Directory.GetFiles(folder).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n, StringComparer.Ordinal))
     End Sub
 
+    ' The last case closes the delimiter dialog instead of clicking OK: no message then.
     <Theory>
-    <InlineData("Start_1", "out.xyz", "nrows 2|ncols 3|xllcorner 100|yllcorner 200|cellsize 10|NODATA_value -9999")>
-    <InlineData("Start_2", "out.bil", "ncols 3|nrows 2|xllcorner 100|yllcorner 200|cellsize 10|Nodata_value -9999")>
-    Sub BrokenHeaderWritesNothingAndEnablesTheForm(button As String, name As String, header As String)
-        Assert.Equal(1, ClickThrough(main, button, {Grid(header), Path.Combine(folder, name)}))
+    <InlineData("Start_1", "out.xyz", "nrows 2|ncols 3|xllcorner 100|yllcorner 200|cellsize 10|NODATA_value -9999", 1)>
+    <InlineData("Start_2", "out.bil", "ncols 3|nrows 2|xllcorner 100|yllcorner 200|cellsize 10|Nodata_value -9999", 1)>
+    <InlineData("Start_1", "out.xyz", GoodHeader, 0)>
+    Sub BrokenHeaderOrClosedDelimiterDialogWritesNothing(button As String, name As String, header As String, messages As Integer)
+        Assert.Equal(messages, ClickThrough(main, button, {Grid(header), Path.Combine(folder, name)}))
         Assert.Equal({Path.Combine(folder, "grid.asc")}, Directory.GetFiles(folder))
         Assert.True(main.Enabled)
+    End Sub
+
+    <Theory>
+    <InlineData("Start_1", "out.xyz")>
+    <InlineData("Start_2", "out.bil")>
+    Sub BodyShorterThanTheHeaderIsReportedAndClosesTheFiles(button As String, name As String)
+        Dim grid = Me.Grid(GoodHeader.Replace("nrows 2", "nrows 3"))
+        Assert.Equal(1, ClickThrough(main, button, {grid, Path.Combine(folder, name)}, "comma"))
+        Assert.True(main.Enabled)
+        File.Open(grid, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
     End Sub
 End Class

@@ -5,9 +5,10 @@
 Module Dialogs
     ''' <summary>
     ''' Clicks the button and answers the open and save dialogs with the next of the names, Form2
-    ''' by ticking the box named delimiter and clicking OK, and a message box by closing it.
-    ''' A dialog that its answer leaves open is closed five seconds later, so that a broken dialog
-    ''' fails the test instead of hanging it. Returns how many message boxes were closed.
+    ''' by ticking the box named delimiter (none if it is "") and clicking OK, or by closing it
+    ''' when delimiter is Nothing, and a message box by closing it. A dialog that its answer
+    ''' leaves open is closed five seconds later, so that a broken dialog fails the test instead
+    ''' of hanging it. Returns how many message boxes were closed.
     ''' </summary>
     Function ClickThrough(main As Form, button As String, names As String(), Optional delimiter As String = Nothing) As Integer
         Dim ticks As New Dictionary(Of Form, Integer)
@@ -21,8 +22,10 @@ Module Dialogs
                     If ticks(dialog) = 50 Then dialog.Close()
                     If ticks(dialog) > 1 Then Continue For
                     Dim accept = dialog.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Open" OrElse b.Text = "Save")
-                    If dialog.Name = "Form2" Then
-                        CType(dialog.Controls(delimiter), CheckBox).Checked = True
+                    If dialog.Name = "Form2" AndAlso delimiter Is Nothing Then
+                        dialog.Close()
+                    ElseIf dialog.Name = "Form2" Then
+                        If delimiter <> "" Then CType(dialog.Controls(delimiter), CheckBox).Checked = True
                         CType(dialog.Controls("OK"), Button).PerformClick()
                     ElseIf accept IsNot Nothing Then
                         dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = names(nextName)
