@@ -25,7 +25,7 @@ Partial Class ASCIIGrid2XYZ
         Me.Start_1 = New System.Windows.Forms.Button()
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
         Me.Start_2 = New System.Windows.Forms.Button()
-        Me.Star_3 = New System.Windows.Forms.Button()
+        Me.Start_3 = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'Start_1
@@ -53,22 +53,22 @@ Partial Class ASCIIGrid2XYZ
         Me.Start_2.Text = "Convert ASCII grid to BIL"
         Me.Start_2.UseVisualStyleBackColor = True
         '
-        'Star_3
+        'Start_3
         '
-        Me.Star_3.Enabled = False
-        Me.Star_3.Location = New System.Drawing.Point(12, 95)
-        Me.Star_3.Name = "Star_3"
-        Me.Star_3.Size = New System.Drawing.Size(268, 28)
-        Me.Star_3.TabIndex = 3
-        Me.Star_3.Text = "Convert BIL to ASCII grid"
-        Me.Star_3.UseVisualStyleBackColor = True
+        Me.Start_3.Enabled = False
+        Me.Start_3.Location = New System.Drawing.Point(12, 95)
+        Me.Start_3.Name = "Start_3"
+        Me.Start_3.Size = New System.Drawing.Size(268, 28)
+        Me.Start_3.TabIndex = 3
+        Me.Start_3.Text = "Convert BIL to ASCII grid"
+        Me.Start_3.UseVisualStyleBackColor = True
         '
         'ASCIIGrid2XYZ
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(292, 203)
-        Me.Controls.Add(Me.Star_3)
+        Me.Controls.Add(Me.Start_3)
         Me.Controls.Add(Me.Start_2)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.Start_1)
@@ -80,5 +80,5 @@ Partial Class ASCIIGrid2XYZ
     Friend WithEvents Start_1 As System.Windows.Forms.Button
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents Start_2 As System.Windows.Forms.Button
-    Friend WithEvents Star_3 As System.Windows.Forms.Button
+    Friend WithEvents Start_3 As System.Windows.Forms.Button
 End Class

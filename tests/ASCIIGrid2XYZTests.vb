@@ -38,7 +38,7 @@ Public Class ASCIIGrid2XYZTests
             If window IsNot Nothing Then Exit For
         Next
         Assert.NotNull(window)
-        Assert.False(window.Controls("Star_3").Enabled)
+        Assert.False(window.Controls("Start_3").Enabled)
         window.Invoke(Sub() window.Close())
         Assert.True(program.Join(20000))
     End Sub
