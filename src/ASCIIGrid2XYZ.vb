@@ -10,7 +10,7 @@ Public Class ASCIIGrid2XYZ
         ' A read or write error, such as a grid body with fewer values than the header declares,
         ' goes to CloseFiles, which reports it, closes the files and enables the form again.
         On Error GoTo CloseFiles
-        Dim x0, x1, x2, cellsize, xy As Double 'x0 is the xllcorner, xy is the yllcorner
+        Dim x0, x1, y1, cellsize, y0 As Double 'x0 is the xllcorner, y0 is the yllcorner
         Dim i, k, nrows, ncols As Integer
         Dim delimiter, tosavex, tosavey, tosavez As String
         Dim nodata, elev As Double
@@ -64,7 +64,7 @@ Public Class ASCIIGrid2XYZ
                                     'Read the northing in lower left corner
                                     Input(file_number, outdata)
                                     If Mid(outdata, 1, 9) = "yllcorner" Then
-                                        xy = Val(Mid(outdata, 10, Len(outdata) - 9))
+                                        y0 = Val(Mid(outdata, 10, Len(outdata) - 9))
                                         'Read the cellsize
                                         Input(file_number, outdata)
                                         If Mid(outdata, 1, 8) = "cellsize" Then
@@ -112,7 +112,7 @@ Public Class ASCIIGrid2XYZ
                                                     'Refresh the progress bar on the form
                                                     Application.DoEvents()
                                                     'Calculate the northing of the grid cell
-                                                    x2 = xy + (nrows - i + 0.5) * cellsize
+                                                    y1 = y0 + (nrows - i + 0.5) * cellsize
                                                     ' Rows run from the top down, so row i has its
                                                     ' centre at yllcorner + (nrows - i + 0.5) *
                                                     ' cellsize. With yllcorner 0, cellsize 10 and nrows
@@ -135,7 +135,7 @@ Public Class ASCIIGrid2XYZ
                                                             ' comma delimiter therefore cannot clash with the
                                                             ' decimal point.
                                                             tosavex = Trim(Str(x1))
-                                                            tosavey = Trim(Str(x2))
+                                                            tosavey = Trim(Str(y1))
                                                             tosavez = Trim(Str(elev))
                                                             PrintLine(out_file_number, tosavex & delimiter & tosavey & delimiter & tosavez)
                                                         End If
@@ -203,8 +203,8 @@ CloseFiles:
         Me.Enabled = False 'Disable the Form
         ' Read and write errors go to CloseFiles, as in Start_1_Click.
         On Error GoTo CloseFiles
-        ' x1 and y1 hold the lower-left corner, not a cell centre.
-        Dim x1, y1, cellsize As Double
+        ' x0 and y0 hold the lower-left corner, not a cell centre.
+        Dim x0, y0, cellsize As Double
         Dim ncols, nrows As Integer
         Dim xhdrname As String 'Name of the BIL header file
         Dim nodata As Double
@@ -245,11 +245,11 @@ CloseFiles:
                                 'Read the easting in lower left corner
                                 Input(file_number, outdata)
                                 If Mid(outdata, 1, 9) = "xllcorner" Then
-                                    x1 = Val(Mid(outdata, 10, Len(outdata) - 9))
+                                    x0 = Val(Mid(outdata, 10, Len(outdata) - 9))
                                     'Read the northing in lower left corner
                                     Input(file_number, outdata)
                                     If Mid(outdata, 1, 9) = "yllcorner" Then
-                                        y1 = Val(Mid(outdata, 10, Len(outdata) - 9))
+                                        y0 = Val(Mid(outdata, 10, Len(outdata) - 9))
                                         'Read the cellsize
                                         Input(file_number, outdata)
                                         If Mid(outdata, 1, 8) = "cellsize" Then
@@ -344,8 +344,8 @@ CloseFiles:
                                                 ' ULXMAP and ULYMAP give the centre of the
                                                 ' upper-left cell. With xllcorner 100, yllcorner 0,
                                                 ' cellsize 10 and nrows 3, they are 105 and 25.
-                                                PrintLine(bil_file_number, "ULXMAP         " & Str(x1 + 0.5 * cellsize))
-                                                PrintLine(bil_file_number, "ULYMAP         " & Str(y1 + cellsize * (nrows - 0.5)))
+                                                PrintLine(bil_file_number, "ULXMAP         " & Str(x0 + 0.5 * cellsize))
+                                                PrintLine(bil_file_number, "ULYMAP         " & Str(y0 + cellsize * (nrows - 0.5)))
                                                 PrintLine(bil_file_number, "XDIM           " & Str(cellsize))
                                                 PrintLine(bil_file_number, "YDIM           " & Str(cellsize))
                                                 FileClose(bil_file_number)
