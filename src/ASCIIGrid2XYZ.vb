@@ -288,7 +288,7 @@ CloseFiles:
 
                                                 'Code to read the .asc (as a loop) and store the 32
                                                 'bit values in an array
-                                                Dim defMatrix(ncols - 1, nrows - 1) As Single
+                                                Dim elevMatrix(ncols - 1, nrows - 1) As Single
                                                 ' The matrix is indexed (column, row), both
                                                 ' zero-based, and is filled in the order the rows
                                                 ' appear in the file, top row first.
@@ -298,14 +298,14 @@ CloseFiles:
                                                     'Refresh the progress bar on the form
                                                     Application.DoEvents()
                                                     For xbil = 1 To ncols
-                                                        Dim definition As Double
+                                                        Dim elev As Double
                                                         ' Nodata cells are stored as ordinary values. The
                                                         ' NODATA line in the header is what marks them.
-                                                        Input(file_number, definition)
+                                                        Input(file_number, elev)
                                                         ' Storing into Single narrows each Double to 32
                                                         ' bits, which matches NBITS 32. Digits beyond about
                                                         ' seven significant figures are lost.
-                                                        defMatrix(xbil - 1, ybil - 1) = definition
+                                                        elevMatrix(xbil - 1, ybil - 1) = elev
                                                     Next xbil
                                                 Next ybil
 
@@ -316,7 +316,7 @@ CloseFiles:
                                                 ' no array descriptor is written, so the file holds
                                                 ' only ncols * nrows * 4 bytes. For example, 100 by
                                                 ' 50 cells give 20000 bytes.
-                                                FilePut(bil_file_number, defMatrix)
+                                                FilePut(bil_file_number, elevMatrix)
                                                 FileClose(bil_file_number)
 
                                                 'Write the header of the bil
